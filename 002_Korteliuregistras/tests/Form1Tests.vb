@@ -20,10 +20,6 @@ Public Class Form1Tests
         CallPrivate(form, "load_sandelys")
     End Sub
 
-    Private Function Text(ByVal name As String) As String
-        Return Ctl(Of Control)(form, name).Text
-    End Function
-
     <Fact>
     Public Sub StartReadsLaunchersArgument()
         Using program = Launch("Korteliuregistras.exe", "'Provider=MSDataShape.1;Extended Properties=DRIVER={MySQL ODBC 3.51 Driver};SERVER=127.0.0.1;DATABASE=erp;UID=erp;PWD=erp;OPTION=149515;Persist Security Info=True;Data Provider=MSDASQL' '1'")
@@ -36,28 +32,28 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ListsFillFromDatabase()
-        Assert.Equal(2, Ctl(Of ComboBox)(form, "cmbdarb").Items.Count)
-        Assert.Equal({"Gręžtuvas", "Pjūklas"}, Ctl(Of ComboBox)(form, "cmbirank").Items.Cast(Of KeyValuePair(Of String, String)).Select(Function(i) i.Value))
-        Assert.Equal({"Centrinis", "Šiauliai"}, Ctl(Of ComboBox)(form, "cmbSandelys").Items.Cast(Of KeyValuePair(Of String, String)).Select(Function(i) i.Value))
+        Assert.Equal(2, form.cmbdarb.Items.Count)
+        Assert.Equal({"Gręžtuvas", "Pjūklas"}, form.cmbirank.Items.Cast(Of KeyValuePair(Of String, String)).Select(Function(i) i.Value))
+        Assert.Equal({"Centrinis", "Šiauliai"}, form.cmbSandelys.Items.Cast(Of KeyValuePair(Of String, String)).Select(Function(i) i.Value))
     End Sub
 
     <Fact>
     Public Sub ChoosingEmployeeShowsBarcode()
-        Assert.Equal("D1", Text("Label9"))
-        Ctl(Of ComboBox)(form, "cmbdarb").SelectedIndex = 1
-        Assert.Equal("D2", Text("Label9"))
+        Assert.Equal("D1", form.Label9.Text)
+        form.cmbdarb.SelectedIndex = 1
+        Assert.Equal("D2", form.Label9.Text)
     End Sub
 
     <Fact>
     Public Sub EmployeePriskirtiStoresReadCode()
         Click(form, "Button1_Click")
-        Assert.Equal("K1", Text("Label2"))
-        Ctl(Of ComboBox)(form, "cmbdarb").SelectedIndex = 1
+        Assert.Equal("K1", form.Label2.Text)
+        form.cmbdarb.SelectedIndex = 1
         Dim shown = Answering(Sub() Click(form, "Button2_Click"))
         Assert.Equal({"Darbuotojui: Bronius B, priskirtas kodas: K1"}, shown)
         Assert.Equal("K1", Db("SELECT dask FROM dar WHERE darid = 2"))
         Assert.Equal(0L, Db("SELECT COUNT(*) FROM tu_registr_reg"))
-        Assert.Equal("...", Text("Label2"))
+        Assert.Equal("...", form.Label2.Text)
     End Sub
 
     <Fact>
@@ -71,15 +67,15 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub IeskotiFiltersToolsAndKeepsListWithoutMatch()
-        Dim tools = Ctl(Of ComboBox)(form, "cmbirank")
-        Ctl(Of TextBox)(form, "TextBox1").Text = "pjū"
+        Dim tools = form.cmbirank
+        form.TextBox1.Text = "pjū"
         Click(form, "Button5_Click")
         Assert.Equal("2", tools.SelectedValue)
         Assert.Equal(1, tools.Items.Count)
-        Ctl(Of TextBox)(form, "TextBox1").Text = "GR-"
+        form.TextBox1.Text = "GR-"
         Click(form, "Button5_Click")
         Assert.Equal("1", tools.SelectedValue)
-        Ctl(Of TextBox)(form, "TextBox1").Text = "nėra"
+        form.TextBox1.Text = "nėra"
         Click(form, "Button5_Click")
         Assert.Equal("1", tools.SelectedValue)
         Assert.Equal(1, tools.Items.Count)
@@ -87,30 +83,30 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ChoosingToolShowsBarcode()
-        Assert.Equal("...", Text("Label10"))
-        Ctl(Of ComboBox)(form, "cmbirank").SelectedIndex = 1
-        Assert.Equal("OLD", Text("Label10"))
+        Assert.Equal("...", form.Label10.Text)
+        form.cmbirank.SelectedIndex = 1
+        Assert.Equal("OLD", form.Label10.Text)
     End Sub
 
     <Fact>
     Public Sub ToolPriskirtiGivesNewCodeAndRegistersInWarehouse()
         Click(form, "Button4_Click")
-        Assert.Equal("T1", Text("Label5"))
-        Ctl(Of ComboBox)(form, "cmbSandelys").SelectedIndex = 1
+        Assert.Equal("T1", form.Label5.Text)
+        form.cmbSandelys.SelectedIndex = 1
         Dim shown = Answering(Sub() Click(form, "Button3_Click"))
         Assert.Equal({"Įrankiui Gręžtuvas, priskirtas kodas: T1"}, shown)
         Assert.Equal("T1", Db("SELECT GROUP_CONCAT(barkod) FROM scd_lipd WHERE prid = 1"))
         Assert.Equal("2 3 7 " & Date.Today.ToString("yyyy-MM-dd"), Db("SELECT CONCAT_WS(' ', paid, `add`, user, date) FROM tu_registr WHERE prid = 1"))
         Assert.Equal(0L, Db("SELECT COUNT(*) FROM tu_registr_reg"))
-        Assert.Equal("...", Text("Label5"))
+        Assert.Equal("...", form.Label5.Text)
     End Sub
 
     <Fact>
     Public Sub ToolOverwriteNeedsYes()
         Db("INSERT INTO tu_registr (darid, prid, date, `add`, user, paid) VALUES (1, 2, '2020-01-01', 3, 1, 1)")
         Click(form, "Button4_Click")
-        Ctl(Of ComboBox)(form, "cmbirank").SelectedIndex = 1
-        Ctl(Of ComboBox)(form, "cmbSandelys").SelectedIndex = 1
+        form.cmbirank.SelectedIndex = 1
+        form.cmbSandelys.SelectedIndex = 1
         Assert.Equal({"Ar tikrai norite perrašyti įrankio barokdą?"}, Answering(Sub() Click(form, "Button3_Click"), DialogResult.No))
         Assert.Equal("OLD", Db("SELECT barkod FROM scd_lipd WHERE prid = 2"))
         Assert.Equal(1, Db("SELECT paid FROM tu_registr"))

@@ -33,17 +33,18 @@ Public Module FormTest
         Return Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, exe) & """ """ & argument & """") With {.UseShellExecute = False})
     End Function
 
-    ''' <summary>Waits up to 30 s for a visible window (a form, control or label) whose text matches pattern.</summary>
-    Public Function WindowShows(ByVal pattern As String) As Boolean
-        Using search = Process.Start(New ProcessStartInfo("xdotool", "search --sync --onlyvisible --name """ & pattern & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            If search.WaitForExit(30000) Then Return search.StandardOutput.ReadToEnd().Trim() <> ""
-            search.Kill()
-            Return False
+    ''' <summary>Runs xdotool with these words and gives what it printed; at most 30 s.</summary>
+    Public Function Xdo(ByVal words As String) As String
+        Using xdotool = Process.Start(New ProcessStartInfo("xdotool", words) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            If xdotool.WaitForExit(30000) Then Return xdotool.StandardOutput.ReadToEnd().Trim()
+            xdotool.Kill()
+            Return ""
         End Using
     End Function
 
-    Public Function Ctl(Of T As Control)(ByVal form As Form, ByVal name As String) As T
-        Return DirectCast(form.Controls.Find(name, True)(0), T)
+    ''' <summary>Waits for a visible window (a form, control or label) whose text matches pattern.</summary>
+    Public Function WindowShows(ByVal pattern As String) As Boolean
+        Return Xdo("search --sync --onlyvisible --name """ & pattern & """") <> ""
     End Function
 
     ''' <summary>

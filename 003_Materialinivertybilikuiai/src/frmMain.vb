@@ -93,6 +93,7 @@ Public Class frmMain
         paid = selected_sand.ItemData
 
         sql = "call `dev_prc_rests`(@paid, @data, '0');"
+        processThread.Show("Fiksuojami likučiai, palaukite...")
 
         Using cn As New MySqlConnection(cnConnection1)
             Using cmd As New MySqlCommand(sql, cn)
@@ -105,6 +106,7 @@ Public Class frmMain
         End Using
         ' Refreshes the archive list so that a new snapshot appears in it.
         archyvas()
+        processThread.Close()
     End Sub
 
     Private Sub info_load()
@@ -134,6 +136,7 @@ Public Class frmMain
         " inner join pg_zodynas as pz on pz.pg_id=pg.pg_id_v left join scd_lipd on scd_lipd.prid=mat_likuciai.prid " & _
         " where mat_likuciai.paid = @paid and mat_likuciai.fixed_date = @data " & and_s & _
         " group by mat_likuciai.prid"
+        processThread.Show("Kraunami duomenys, palaukite...")
 
         Using cn As New MySqlConnection(cnConnection1)
             Using cmd As New MySqlCommand(sql, cn)
@@ -166,6 +169,7 @@ Public Class frmMain
         End Using
 
         result()
+        processThread.Close()
         dg1.Visible = True
     End Sub
 

@@ -11,6 +11,10 @@ Public Class processThread
     ''' Holds every thread started by Show, newest last, so Start can reach it by index.
     ''' </summary>
     Private Shared t As List(Of System.Threading.Thread) = New List(Of System.Threading.Thread)
+    ''' <summary>
+    ''' The windows that showForm has made and Close has not closed yet; guarded, as t is, by SyncLock t.
+    ''' </summary>
+    Private Shared forms As List(Of Form) = New List(Of Form)
 
     ''' <summary>
     ''' Each call runs showForm on its own new thread. Any failure to create or start it is
@@ -18,10 +22,12 @@ Public Class processThread
     ''' </summary>
     Public Shared Sub Show(ByVal message As String)
         Try
+            SyncLock t
             t.Add(New System.Threading.Thread(AddressOf showForm))
             ' The message goes in as the thread's start argument, and showForm receives it as its
             ' parameter.
             t.Item(t.Count - 1).Start(message)
+            End SyncLock
         Catch ex As Exception
         End Try
     End Sub
@@ -47,16 +53,36 @@ Public Class processThread
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Closes every window that Show has opened. A thread that has not shown its window yet finds itself
+    ''' no longer in t and shows none.
+    ''' </summary>
     Public Shared Sub Close()
         Try
-
+            SyncLock t
+                For Each f As Form In forms
+                    f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                Next
+                forms.Clear()
+                t.Clear()
+            End SyncLock
         Catch ex As Exception
         End Try
     End Sub
 
     Private Shared Sub showForm(ByVal message As String)
         Try
-
+            Dim f As New Form With {.Text = My.Application.Info.Title, .FormBorderStyle = FormBorderStyle.FixedToolWindow, _
+                .ControlBox = False, .StartPosition = FormStartPosition.CenterScreen, .Size = New Size(300, 100), .TopMost = True}
+            f.Controls.Add(New Label With {.Text = message, .Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleCenter})
+            AddHandler f.Disposed, AddressOf formDisposed
+            ' The handle is made here, so that Close can reach the window through its thread.
+            Dim handle As IntPtr = f.Handle
+            SyncLock t
+                If Not t.Contains(Thread.CurrentThread) Then Exit Sub
+                forms.Add(f)
+            End SyncLock
+            Application.Run(f)
         Catch ex As Exception
         End Try
     End Sub
