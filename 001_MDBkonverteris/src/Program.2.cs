@@ -3,8 +3,6 @@ using System;
 public partial class Program
 {
 
-    private dynamic accessApp;
-
     private string concatStrings(string sql)
     {
         dynamic rst = accessApp.CurrentDb().OpenRecordset(sql);

@@ -4,8 +4,6 @@ using Microsoft.Office.Interop.Excel;
 
 public partial class Program
 {
-    private dynamic accessApp;
-
     #region Methods
 
     private decimal getDecimalSum(string sql)
@@ -30,9 +28,8 @@ public partial class Program
         // The table is rebuilt from the file on each call.
         importedInfoDict.Clear();
 
-        // Excel is started by CLSID through late binding, so no typed application object is
-        // needed.
-        dynamic excelApp = Activator.CreateInstance(Type.GetTypeFromCLSID(new Guid("00024500-0000-0000-C000-000000000046")));
+        // Excel is made through its interop class (on Windows the same activation by CLSID).
+        dynamic excelApp = new Microsoft.Office.Interop.Excel.Application();
         dynamic workbook = null;
         dynamic InfoWorksheet = null;
         try
@@ -66,16 +63,17 @@ public partial class Program
         }
         finally
         {
-            // The workbook is closed without saving before Quit, and the COM objects are released
-            // afterwards, so no Excel process is left running after an error.
+            // The workbook is closed without saving before Quit, and those objects that are COM objects
+            // are released afterwards, so no Excel process is left running after an error.
             if (workbook != null)
                 workbook.Close(false, System.Type.Missing, System.Type.Missing);
             excelApp.Quit();
-            if (InfoWorksheet != null)
+            if (InfoWorksheet != null && System.Runtime.InteropServices.Marshal.IsComObject(InfoWorksheet))
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(InfoWorksheet);
-            if (workbook != null)
+            if (workbook != null && System.Runtime.InteropServices.Marshal.IsComObject(workbook))
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(workbook);
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(excelApp);
+            if (System.Runtime.InteropServices.Marshal.IsComObject(excelApp))
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(excelApp);
         }
     }
 

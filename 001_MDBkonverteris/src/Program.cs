@@ -9,7 +9,7 @@ public partial class Program
 {
     private static string company;
     private Type accessType;
-    private object accessApp;
+    private dynamic accessApp;
     private static string[] par;
 
     [DllImport("user32.dll", EntryPoint = "GetWindowThreadProcessId", SetLastError = true)]

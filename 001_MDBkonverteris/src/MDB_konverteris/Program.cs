@@ -3,13 +3,8 @@ using System.Collections.Generic;
 
 using Microsoft.Win32;
 
-namespace MDB_konverteris
+public partial class Program
 {
-	public partial class Program
-	{
-		private dynamic accessApp;
-
-		public Dictionary<int, decimal> glassWeightsDictionary = new Dictionary<int, decimal>();
 		private void getGlassWeights()
 		{
 			// Clearing first stops Add from throwing on elevations kept from a previous call.
@@ -29,5 +24,4 @@ namespace MDB_konverteris
 			}
 			Recordset.Close();
 		}
-	}
 }
