@@ -22,12 +22,8 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub StartReadsLaunchersArgument()
-        Using program = Launch("Korteliuregistras.exe", "'Provider=MSDataShape.1;Extended Properties=DRIVER={MySQL ODBC 3.51 Driver};SERVER=127.0.0.1;DATABASE=erp;UID=erp;PWD=erp;OPTION=149515;Persist Security Info=True;Data Provider=MSDASQL' '1'")
-            ' The first employee's barcode shows once Form1_Load has connected and filled the lists.
-            Dim shown = WindowShows("^D1$")
-            If Not program.HasExited Then program.Kill()
-            Assert.True(shown)
-        End Using
+        ' The first employee's barcode shows once Form1_Load has connected and filled the lists.
+        Assert.True(StartShows("Korteliuregistras.exe", "", "^D1$"))
     End Sub
 
     <Fact>

@@ -28,9 +28,19 @@ Public Module FormTest
         target.GetType().GetField(name, Hidden).SetValue(target, value)
     End Sub
 
-    ''' <summary>Starts the built program beside the tests as the launcher does, with one argument.</summary>
-    Public Function Launch(ByVal exe As String, ByVal argument As String) As Process
-        Return Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, exe) & """ """ & argument & """") With {.UseShellExecute = False})
+    Public Const LauncherArgument As String = "'Provider=MSDataShape.1;Extended Properties=DRIVER={MySQL ODBC 3.51 Driver};SERVER=127.0.0.1;DATABASE=erp;UID=erp;PWD=erp;OPTION=149515;Persist Security Info=True;Data Provider=MSDASQL' '1'"
+
+    ''' <summary>
+    ''' Starts the built program beside the tests as the launcher does, runs xdotool with these words, if
+    ''' any, and tells whether a window matching pattern shows then.
+    ''' </summary>
+    Public Function StartShows(ByVal exe As String, ByVal xdotoolWords As String, ByVal pattern As String) As Boolean
+        Using program = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, exe) & """ """ & LauncherArgument & """") With {.UseShellExecute = False})
+            If xdotoolWords <> "" Then Xdo(xdotoolWords)
+            Dim shown = WindowShows(pattern)
+            If Not program.HasExited Then program.Kill()
+            Return shown
+        End Using
     End Function
 
     ''' <summary>Runs xdotool with these words and gives what it printed; at most 30 s.</summary>

@@ -23,10 +23,10 @@ Public Class processThread
     Public Shared Sub Show(ByVal message As String)
         Try
             SyncLock t
-            t.Add(New System.Threading.Thread(AddressOf showForm))
-            ' The message goes in as the thread's start argument, and showForm receives it as its
-            ' parameter.
-            t.Item(t.Count - 1).Start(message)
+                t.Add(New System.Threading.Thread(AddressOf showForm))
+                ' The message goes in as the thread's start argument, and showForm receives it as its
+                ' parameter.
+                t.Item(t.Count - 1).Start(message)
             End SyncLock
         Catch ex As Exception
         End Try
@@ -79,7 +79,10 @@ Public Class processThread
             ' The handle is made here, so that Close can reach the window through its thread.
             Dim handle As IntPtr = f.Handle
             SyncLock t
-                If Not t.Contains(Thread.CurrentThread) Then Exit Sub
+                If Not t.Contains(Thread.CurrentThread) Then
+                    f.Dispose()
+                    Exit Sub
+                End If
                 forms.Add(f)
             End SyncLock
             Application.Run(f)

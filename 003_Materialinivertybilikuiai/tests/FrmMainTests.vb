@@ -35,13 +35,8 @@ Public Class FrmMainTests
 
     <Fact>
     Public Sub StartReadsLaunchersArgument()
-        Using program = Launch("Materialinivertybilikuiai.exe", "'Provider=MSDataShape.1;Extended Properties=DRIVER={MySQL ODBC 3.51 Driver};SERVER=127.0.0.1;DATABASE=erp;UID=erp;PWD=erp;OPTION=149515;Persist Security Info=True;Data Provider=MSDASQL' '1'")
-            ' Picks the first warehouse of the list that frmMain_Load filled: the box beside its label.
-            Xdo("search --sync --onlyvisible --name ""^Pasirinkite sand"" mousemove --window %1 150 5 click 1 sleep 0.5 key Down")
-            Dim shown = WindowShows("^Centrinis$")
-            If Not program.HasExited Then program.Kill()
-            Assert.True(shown)
-        End Using
+        ' Picks the first warehouse of the list that frmMain_Load filled: the box beside its label.
+        Assert.True(StartShows("Materialinivertybilikuiai.exe", "search --sync --onlyvisible --name ""^Pasirinkite sand"" mousemove --window %1 150 5 click 1 sleep 0.5 key Down", "^Centrinis$"))
     End Sub
 
     <Fact>
