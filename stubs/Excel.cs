@@ -120,7 +120,6 @@ namespace Microsoft.Office.Interop.Excel
                 if (value.IsDateTime) return value.GetDateTime();
                 return value.ToString();
             }
-            set => range.Value = XLCellValue.FromObject(value);
         }
     }
 }
