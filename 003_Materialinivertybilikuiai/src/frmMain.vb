@@ -88,7 +88,10 @@ Public Class frmMain
     Private Sub cmdFiksuoti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFiksuoti.Click
         ' Converts the picker text, which uses the custom yyyy.MM.dd format, back to a Date.
         data = dtpData.Text
-        ' A warehouse must be picked from the list, because SelectedIndex is -1 otherwise.
+        If cmbSandelys.SelectedIndex = -1 Then
+            MessageBox.Show("Pasirinkite sandėlį!")
+            Exit Sub
+        End If
         Dim selected_sand As MyList = cmbSandelys.Items(cmbSandelys.SelectedIndex)
         paid = selected_sand.ItemData
 
@@ -115,9 +118,13 @@ Public Class frmMain
 
         dg1.Visible = False
         dg1.Rows.Clear()
-        ' A snapshot must be selected in the archive list even when loading from Button1, because
-        ' the warehouse name shown in the grid is read from that item.
-        sand = lstArchyvas.SelectedItem.ToString
+        ' The warehouse name shown in the grid is read from the selected archive item when it is
+        ' the loaded warehouse's, else from the chosen warehouse.
+        If lstArchyvas.SelectedItem IsNot Nothing AndAlso lstArchyvas.SelectedItem.ItemData = paid Then
+            sand = lstArchyvas.SelectedItem.ToString
+        Else
+            sand = cmbSandelys.Text
+        End If
         sand = sand.Split("(")(0)
 
         If CheckBox1.Checked = True Then
@@ -157,8 +164,8 @@ Public Class frmMain
                         dg1.Rows(dg1.Rows.Count - 2).Cells("katalogo_kodas").Value = dr("g_kodas")
                         dg1.Rows(dg1.Rows.Count - 2).Cells("grupe").Value = charc(dr("pavad"))
                         dg1.Rows(dg1.Rows.Count - 2).Cells("nuskan_kiek1").Value = dr("scanned_amount")
-                        ' Both scanned columns start equal. result() compares nuskanuota_viso,
-                        ' while btnIssaugoti saves nuskan_kiek1.
+                        ' Both scanned columns start equal. result() compares, and btnIssaugoti
+                        ' saves, the edited nuskan_kiek1.
                         dg1.Rows(dg1.Rows.Count - 2).Cells("nuskanuota_viso").Value = dr("scanned_amount")
                         dg1.Rows(dg1.Rows.Count - 2).Cells("prid").Value = charc(dr("prid"))
                         dg1.Rows(dg1.Rows.Count - 2).Cells("id").Value = charc(dr("pa_id"))
@@ -184,7 +191,7 @@ Public Class frmMain
         Dim rez As Integer
         ' Stops before the placeholder row.
         For j = 0 To dg1.RowCount - 2
-            rez = dg1.Rows(j).Cells("nuskanuota_viso").Value - dg1.Rows(j).Cells("kiekis").Value
+            rez = dg1.Rows(j).Cells("nuskan_kiek1").Value - dg1.Rows(j).Cells("kiekis").Value
             dg1.Rows(j).Cells("rezultatas").Value = rez
             If rez < 0 Then
                 dg1.Rows(j).DefaultCellStyle.BackColor = Color.MistyRose
@@ -199,7 +206,7 @@ Public Class frmMain
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        If cmbSandelys.Text = "" Then
+        If cmbSandelys.SelectedIndex = -1 Then
             MessageBox.Show("Pasirinkite sandėlį!")
             Exit Sub
         End If
@@ -214,6 +221,7 @@ Public Class frmMain
     Private Sub cmdSpausdinti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSpausdinti.Click
         On Error Resume Next
         PrintDocument1.Print()
+        If Err.Number <> 0 Then MessageBox.Show(Err.Description)
     End Sub
 
     Private Sub dtpData_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpData.ValueChanged
@@ -239,6 +247,7 @@ Public Class frmMain
     End Function
 
     Private Sub lstArchyvas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstArchyvas.Click
+        If lstArchyvas.SelectedItem Is Nothing Then Exit Sub
         Dim sel As String = lstArchyvas.SelectedItem.ToString
 
         ' Takes the text between the first "(" and the next ")". For example, "Name (X)" gives
@@ -265,7 +274,7 @@ Public Class frmMain
         ElseIf result = DialogResult.No Then
             Exit Sub
         Else
-            If result = DialogResult.Yes Then
+            If result = DialogResult.Yes AndAlso lstArchyvas.SelectedIndex <> -1 Then
                 Dim selected_sand As MyList = lstArchyvas.Items(lstArchyvas.SelectedIndex)
                 paid = selected_sand.ItemData
                 Dim selected_date As String
@@ -296,9 +305,10 @@ Public Class frmMain
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         ' Captures the grid as drawn on screen, so only the visible rows reach the page, and no
         ' further pages are requested.
-        Dim bitmapToPrint As New Bitmap(dg1.Width, dg1.Height)
-        dg1.DrawToBitmap(bitmapToPrint, New Rectangle(0, 0, dg1.Width, dg1.Height))
-        e.Graphics.DrawImage(bitmapToPrint, 0, 0)
+        Using bitmapToPrint As New Bitmap(dg1.Width, dg1.Height)
+            dg1.DrawToBitmap(bitmapToPrint, New Rectangle(0, 0, dg1.Width, dg1.Height))
+            e.Graphics.DrawImage(bitmapToPrint, 0, 0)
+        End Using
     End Sub
 
     Private Sub lstArchyvas_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstArchyvas.SelectedIndexChanged
@@ -322,7 +332,7 @@ Public Class frmMain
 
     Private Sub ExportToExcel(ByVal DGV As DataGridView)
         ' Overwrites any existing file.
-        Dim SW As StreamWriter = New StreamWriter(FlNm, False)
+        Using SW As StreamWriter = New StreamWriter(FlNm, False)
         Dim k As Integer
         With SW
             .WriteLine("<?xml version=""1.0""?>")
@@ -403,7 +413,7 @@ Public Class frmMain
             'Close and kill the StreamWriter object.
             .Close()
         End With
-        SW = Nothing
+        End Using
     End Sub
 
     Private Sub dg1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dg1.CellContentClick

@@ -50,6 +50,8 @@ Public Class FrmMainTests
 
     <Fact>
     Public Sub FiksuotiFixesBalanceOfChosenDate()
+        Assert.Equal({"Pasirinkite sandėlį!"}, Answering(Sub() Click(form, "cmdFiksuoti_Click")))
+        Assert.Equal(0L, Db("SELECT COUNT(*) FROM mat_likuciai"))
         form.cmbSandelys.SelectedIndex = 0
         Click(form, "cmdFiksuoti_Click")
         Assert.Equal("1:2:0 2:1:0", Db("SELECT GROUP_CONCAT(CONCAT_WS(':', prid, amount, scanned_amount) ORDER BY prid SEPARATOR ' ') FROM mat_likuciai WHERE paid = 1 AND fixed_date = CURDATE()"))
@@ -69,21 +71,35 @@ Public Class FrmMainTests
 
         form.CheckBox1.Checked = True
         form.cmbSandelys.SelectedIndex = 0
+        form.lstArchyvas.SelectedIndex = -1
         Click(form, "Button1_Click")
         Assert.Equal({"Gręžtuvas", "Pjūklas", "Kaltas"}, Column("pr_pavad"))
+        Assert.Equal({"Centrinis", "Centrinis", "Centrinis"}, Column("sandelis"))
+        ' Rodyti names the chosen warehouse, not that of another warehouse's selected snapshot.
+        Db("INSERT INTO mat_likuciai (paid, prid, fixed_date, amount) VALUES (2, 4, CURDATE(), 1)")
+        CallPrivate(form, "archyvas")
+        form.lstArchyvas.SelectedIndex = 1
+        Click(form, "Button1_Click")
+        Assert.Equal({"Centrinis", "Centrinis", "Centrinis"}, Column("sandelis"))
     End Sub
 
     <Fact>
     Public Sub RodytiNeedsWarehouse()
         Assert.Equal({"Pasirinkite sandėlį!"}, Answering(Sub() Click(form, "Button1_Click")))
+        ' So does a name typed in, not chosen from the list.
+        form.cmbSandelys.Text = "Centr"
+        Assert.Equal({"Pasirinkite sandėlį!"}, Answering(Sub() Click(form, "Button1_Click")))
+        Assert.Empty(Column("pr_pavad"))
+        ' A click on the archive list with no entry in it shows nothing.
+        Click(form, "lstArchyvas_Click")
         Assert.Empty(Column("pr_pavad"))
     End Sub
 
     <Fact>
     Public Sub EditingScannedAmountRecolours()
         LoadSnapshot()
-        form.dg1.Rows(0).Cells("nuskanuota_viso").Value = "2"
-        CallPrivate(form, "dg1_CellEndEdit", form.dg1, New DataGridViewCellEventArgs(8, 0))
+        form.dg1.Rows(0).Cells("nuskan_kiek1").Value = "2"
+        CallPrivate(form, "dg1_CellEndEdit", form.dg1, New DataGridViewCellEventArgs(7, 0))
         Assert.Equal(0, form.dg1.Rows(0).Cells("rezultatas").Value)
         Assert.Equal(Color.LightGreen, form.dg1.Rows(0).DefaultCellStyle.BackColor)
     End Sub
@@ -104,6 +120,11 @@ Public Class FrmMainTests
             Assert.Equal({"Ar tikrai norite ištrinti pasirinktą archyvą?"}, Answering(Sub() Click(form, "cmdTrinti_Click"), answer))
             Assert.Equal(5L, Db("SELECT COUNT(*) FROM mat_likuciai"))
         Next
+        ' With no entry selected, "Yes" deletes nothing.
+        form.lstArchyvas.SelectedIndex = -1
+        Answering(Sub() Click(form, "cmdTrinti_Click"), DialogResult.Yes)
+        Assert.Equal(5L, Db("SELECT COUNT(*) FROM mat_likuciai"))
+        form.lstArchyvas.SelectedIndex = 0
         Answering(Sub() Click(form, "cmdTrinti_Click"), DialogResult.Yes)
         Assert.Equal(1L, Db("SELECT COUNT(*) FROM mat_likuciai"))
         Assert.Equal({"Šiauliai (" & today & ")"}, form.lstArchyvas.Items.Cast(Of Object).Select(Function(i) i.ToString()))
