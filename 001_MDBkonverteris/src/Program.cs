@@ -22,7 +22,7 @@ public partial class Program
         try
         {
             par = args;
-            if (par.Count() > 0)
+            if (par.Count() > 1)
             {
                 Program p = new Program();
                 // The company code is read from the second argument, so at least two arguments are

@@ -74,7 +74,6 @@ public class ProgramTests : IDisposable
     [Fact]
     public void FailuresWriteNoWorkbook()
     {
-        Main(database);
         Main(Path.Combine(dir, "nera.db"), "uab");
         Assert.False(File.Exists(Path.Combine(dir, "nera.db")));
         File.Delete("Priedu_lentele.xlsx");
@@ -83,14 +82,18 @@ public class ProgramTests : IDisposable
     }
 
     [Fact]
-    public void NoArgumentEndsWithoutOutput()
+    public void TooFewArgumentsEndWithoutOutput()
     {
-        ProcessStartInfo start = new ProcessStartInfo("mono", "\"" + Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MDB_konverteris.exe") + "\"") { UseShellExecute = false, RedirectStandardOutput = true };
-        using (Process program = Process.Start(start))
+        foreach (string arguments in new[] { "", " \"" + database + "\"" })
         {
-            Assert.Equal("", program.StandardOutput.ReadToEnd());
-            Assert.True(program.WaitForExit(30000));
-            Assert.Equal(0, program.ExitCode);
+            ProcessStartInfo start = new ProcessStartInfo("mono", "\"" + Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MDB_konverteris.exe") + "\"" + arguments) { UseShellExecute = false, RedirectStandardOutput = true };
+            using (Process program = Process.Start(start))
+            {
+                Assert.Equal("", program.StandardOutput.ReadToEnd());
+                Assert.True(program.WaitForExit(30000));
+                Assert.Equal(0, program.ExitCode);
+            }
         }
+        Assert.False(File.Exists(database + ".xlsx"));
     }
 }
