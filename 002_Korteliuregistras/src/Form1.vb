@@ -498,6 +498,7 @@ Public Class Form1
                 width = newWidth
             End If
         Next
+        g.Dispose()
 
         senderComboBox.DropDownWidth = width
 
