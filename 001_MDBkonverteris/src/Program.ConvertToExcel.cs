@@ -1,8 +1,6 @@
 using System;
 using System.Collections.Generic;
-using static System.Net.Mime.MediaTypeNames;
 using Microsoft.Office.Interop.Excel;
-using static System.Console;
 
 public partial class Program
 {

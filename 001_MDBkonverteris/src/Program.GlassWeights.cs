@@ -1,8 +1,6 @@
 using System;
 using System.Collections.Generic;
 
-using Microsoft.Win32;
-
 public partial class Program
 {
 		private void getGlassWeights()

@@ -1,9 +1,6 @@
-using Microsoft.Win32;
 using System;
-using System.Data.OleDb;
 using System.Linq;
 using System.Runtime.InteropServices;
-using System.Windows.Forms;
 
 public partial class Program
 {
