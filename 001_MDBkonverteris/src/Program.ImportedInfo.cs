@@ -42,7 +42,7 @@ public partial class Program
                 System.Type.Missing, System.Type.Missing);
 
             InfoWorksheet = workbook.Sheets[1];
-            Microsoft.Office.Interop.Excel.Range range = (dynamic)InfoWorksheet.UsedRange;
+            Microsoft.Office.Interop.Excel.Range range = InfoWorksheet.UsedRange;
             int iLastRow = range.Rows.Count;
 
             // Row 1 holds headers; data starts at row 2 and runs to the used range's row count,
@@ -79,11 +79,11 @@ public partial class Program
 
     public class ImportedInfo
     {
-        public ImportedInfo(string first, string second, string third)
+        public ImportedInfo(string type, string group, string name)
         {
-            Type = first;
-            Group = second;
-            Name = third;
+            Type = type;
+            Group = group;
+            Name = name;
         }
 
         public string Type { get; set; }
