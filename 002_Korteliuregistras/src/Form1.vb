@@ -160,18 +160,14 @@ Public Class Form1
             Dim item As KeyValuePair(Of String, String)
             item = cmbdarb.SelectedItem
             darid = item.Key
-            item = cmbdarb.SelectedItem
             darb = item.Value
         End If
-
-        Dim duom As String
-        duom = darid
 
         sql = "UPDATE dar SET dask=@dask WHERE darid=@darid"
         Using conn As New MySqlConnection(cn), _
                comm As New MySqlCommand(sql, conn)
             comm.Parameters.AddWithValue("@dask", Label2.Text)
-            comm.Parameters.AddWithValue("@darid", duom & "")
+            comm.Parameters.AddWithValue("@darid", darid & "")
             conn.Open()
             Using reader As MySqlDataReader = comm.ExecuteReader()
 
@@ -245,18 +241,13 @@ Public Class Form1
 
         Dim prod As String
         Dim prodname As String
-        Dim tu_id As String
 
         If cmbirank.Items.Count > 0 Then
             Dim item As KeyValuePair(Of String, String)
             item = cmbirank.SelectedItem
             prod = item.Key
-            item = cmbirank.SelectedItem
             prodname = item.Value
         End If
-
-        Dim duom As String
-        duom = prod
 
         ' Label10 holds "..." only when the selected tool has no scd_lipd row; a row with a NULL
         ' barcode shows an empty string and takes the overwrite path.
@@ -275,7 +266,7 @@ Public Class Form1
                 Using conn As New MySqlConnection(cn), _
                 comm As New MySqlCommand(sql, conn)
                     comm.Parameters.AddWithValue("@barkod", Label5.Text)
-                    comm.Parameters.AddWithValue("@prid", duom & "")
+                    comm.Parameters.AddWithValue("@prid", prod & "")
                     conn.Open()
                     Using reader As MySqlDataReader = comm.ExecuteReader()
                     End Using
@@ -286,7 +277,7 @@ Public Class Form1
             sql = "INSERT INTO scd_lipd (prid, barkod) VALUES(@prid, @barkod )"
             Using conn As New MySqlConnection(cn), _
            comm As New MySqlCommand(sql, conn)
-                comm.Parameters.AddWithValue("@prid", duom & "")
+                comm.Parameters.AddWithValue("@prid", prod & "")
                 comm.Parameters.AddWithValue("@barkod", Label5.Text)
                 conn.Open()
                 Using reader As MySqlDataReader = comm.ExecuteReader()
@@ -315,29 +306,23 @@ Public Class Form1
     End Sub
 
     Private Sub sandelys()
-        Dim datef, sandfid, p_fid, sandfpav, prodname As String
+        Dim datef, paid, prid, sandfpav, prodname As String
         ' The date is passed as text in year-month-day order.
         datef = DateTime.Now().ToString("yyyy-MM-dd")
 
         If cmbSandelys.Items.Count > 0 Then
             Dim item As KeyValuePair(Of String, String)
             item = cmbSandelys.SelectedItem
-            sandfid = item.Key
-            item = cmbSandelys.SelectedItem
+            paid = item.Key
             sandfpav = item.Value
         End If
 
         If cmbirank.Items.Count > 0 Then
             Dim item As KeyValuePair(Of String, String)
             item = cmbirank.SelectedItem
-            p_fid = item.Key
-            item = cmbirank.SelectedItem
+            prid = item.Key
             prodname = item.Value
         End If
-
-        Dim paid, prid As String
-        paid = sandfid
-        prid = p_fid
 
         Dim tu_id As String = ""
         ' Finds the tool's row with `add` = 3; with several rows, the last one read wins.
@@ -415,18 +400,13 @@ Public Class Form1
                 Dim item As KeyValuePair(Of String, String)
                 item = cmbdarb.SelectedItem
                 darid = item.Key
-                item = cmbdarb.SelectedItem
                 darb = item.Value
             End If
-
-            Dim duom As String
-
-            duom = darid
 
             sql = "SELECT dask FROM dar WHERE darid=@darid"
             Using conn As New MySqlConnection(cn), _
             comm As New MySqlCommand(sql, conn)
-                comm.Parameters.AddWithValue("@darid", duom & "")
+                comm.Parameters.AddWithValue("@darid", darid & "")
                 conn.Open()
                 Using reader As MySqlDataReader = comm.ExecuteReader()
                     While reader.Read()
@@ -447,19 +427,15 @@ Public Class Form1
                 Dim item As KeyValuePair(Of String, String)
                 item = cmbirank.SelectedItem
                 prod = item.Key
-                item = cmbirank.SelectedItem
                 prodname = item.Value
             End If
 
             Label10.Text = "..."
 
-            Dim duom As String
-            duom = prod
-
             sql = "SELECT barkod FROM scd_lipd WHERE prid=@prid"
             Using conn As New MySqlConnection(cn), _
             comm As New MySqlCommand(sql, conn)
-                comm.Parameters.AddWithValue("@prid", duom & "")
+                comm.Parameters.AddWithValue("@prid", prod & "")
                 conn.Open()
                 Using reader As MySqlDataReader = comm.ExecuteReader()
                     While reader.Read()
@@ -491,8 +467,8 @@ Public Class Form1
         Dim newWidth As Integer
         Dim item As String
         Dim i As Integer
-        For i = 0 To DirectCast(sender, ComboBox).Items.Count - 1
-            item = (DirectCast(sender, ComboBox)).GetItemText((DirectCast(sender, ComboBox)).Items(i))
+        For i = 0 To senderComboBox.Items.Count - 1
+            item = senderComboBox.GetItemText(senderComboBox.Items(i))
             newWidth = CInt(g.MeasureString(item, font).Width) + vertScrollBarWidth
             If width < newWidth Then
                 width = newWidth
