@@ -7,7 +7,6 @@ Imports System.Drawing.Printing
 ''' lstArchyvas_Click, cmdFiksuoti and cmdTrinti, and read by info_load.
 ''' </summary>
 Public Class frmMain
-    Dim excelLocation As String
     Dim sql As String
     Dim paid As Integer
     Dim data As Date
@@ -240,9 +239,8 @@ Public Class frmMain
     ''' 29th in a leap year.
     ''' </summary>
     Function LastDayOfMonth(ByVal sourceDate As DateTime) As DateTime
-        Dim RealstDay As New DateTime(sourceDate.Year, sourceDate.Month, 1)
-        Dim LastDayTemp As DateTime = RealstDay.AddMonths(1).AddDays(-1)
-        Return LastDayTemp
+        Dim firstDay As New DateTime(sourceDate.Year, sourceDate.Month, 1)
+        Return firstDay.AddMonths(1).AddDays(-1)
 
     End Function
 
@@ -323,8 +321,7 @@ Public Class frmMain
         ' The file is SpreadsheetML XML, even though it is saved with an .xls extension.
         SaveFileDialog1.Filter = "Excel failai (*.xls*)|*.xls"
         If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
-            excelLocation = SaveFileDialog1.FileName
-            FlNm = excelLocation
+            FlNm = SaveFileDialog1.FileName
             ExportToExcel(dg1)
             MessageBox.Show("Eksportas baigtas!")
         End If
