@@ -407,8 +407,6 @@ Public Class frmMain
             .WriteLine("        </Table>")
             .WriteLine("    </Worksheet>")
             .WriteLine("</Workbook>")
-            'Close and kill the StreamWriter object.
-            .Close()
         End With
         End Using
     End Sub
