@@ -33,6 +33,10 @@ Public Class FrmMainTests
         Return form.dg1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(name).Value).ToArray()
     End Function
 
+    Private Function Archive() As IEnumerable(Of String)
+        Return form.lstArchyvas.Items.Cast(Of Object).Select(Function(i) i.ToString())
+    End Function
+
     <Fact>
     Public Sub StartReadsLaunchersArgument()
         ' Picks the first warehouse of the list that frmMain_Load filled: the box beside its label.
@@ -43,9 +47,9 @@ Public Class FrmMainTests
     Public Sub ArchiveFollowsChosenMonth()
         Db("INSERT INTO mat_likuciai (paid, prid, fixed_date, amount) VALUES (2, 4, CURDATE(), 1), (1, 1, '2020-02-29', 1)")
         CallPrivate(form, "archyvas")
-        Assert.Equal({"Šiauliai (" & today & ")"}, form.lstArchyvas.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+        Assert.Equal({"Šiauliai (" & today & ")"}, Archive())
         form.dtpData.Value = New Date(2020, 2, 1)
-        Assert.Equal({"Centrinis (2020-02-29)"}, form.lstArchyvas.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+        Assert.Equal({"Centrinis (2020-02-29)"}, Archive())
     End Sub
 
     <Fact>
@@ -127,7 +131,7 @@ Public Class FrmMainTests
         form.lstArchyvas.SelectedIndex = 0
         Answering(Sub() Click(form, "cmdTrinti_Click"), DialogResult.Yes)
         Assert.Equal(1L, Db("SELECT COUNT(*) FROM mat_likuciai"))
-        Assert.Equal({"Šiauliai (" & today & ")"}, form.lstArchyvas.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+        Assert.Equal({"Šiauliai (" & today & ")"}, Archive())
         Assert.Empty(Column("pr_pavad"))
     End Sub
 
